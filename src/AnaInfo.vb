@@ -123,7 +123,7 @@ Public Class AnaInfo
         If form Is Nothing Then Exit Sub
 
         'Handle cross threading.
-        If form.MsgWindow.InvokeRequired Then
+        If form.InvokeRequired Then
             form.Invoke(New TimeoutCallback(AddressOf RangeTimeout), New Object() {state})
             Exit Sub
         End If

@@ -94,7 +94,7 @@ Public MustInherit Class BaseInfo
         If form Is Nothing Then Exit Sub
 
         'Handle cross threading.
-        If form.MsgWindow.InvokeRequired Then
+        If form.InvokeRequired Then
             form.Invoke(New TimeoutCallback(AddressOf ReadTimeout), New Object() {state})
             Exit Sub
         End If
@@ -113,7 +113,7 @@ Public MustInherit Class BaseInfo
         If form Is Nothing Then Exit Sub
 
         'Handle cross threading.
-        If form.MsgWindow.InvokeRequired Then
+        If form.InvokeRequired Then
             form.Invoke(New TimeoutCallback(AddressOf WriteTimeout), New Object() {state})
             Exit Sub
         End If

@@ -5,12 +5,6 @@ Imports System.Runtime.InteropServices
 Partial Public Class ZB_DEMO1
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' 255 keeps only the low 8 bits.
-    ''' </summary>
-    Public Const XBEE_MINOR_VERSION_MASK As Integer = 255
-    Public Const XBEE_TYPE_COORDINATOR As Integer = 256
-
     Private Const AUTO_UPDATE_TIME As Integer = 1000
     ''' <summary>
     ''' Used both for the wait after a ping timeout and as the reply wait for the info request.
@@ -395,6 +389,14 @@ Partial Public Class ZB_DEMO1
         End If
     End Sub
 
+    Private Sub AutoUpdate(ByVal state As Object)
+        If InvokeRequired Then
+            Invoke(New TimerCallback(AddressOf Me.AutoUpdate), state)
+        Else
+            SelectedInfo.SendReadsReq(True)
+        End If
+    End Sub
+
     Private Sub XBeeTimeout(ByVal state As Object)
         ' The form is found by name in OpenForms. If it is closed or renamed, the lookup gives
         ' Nothing and the timeout is dropped.
@@ -437,8 +439,7 @@ Partial Public Class ZB_DEMO1
         If (frmB IsNot Nothing) Then
 
             'Check if we need to invoke from another thread
-            '(Only need the ErrorList check to catch errors with debuggers, since _Dialog1 is valid if the List is valid).
-            If frmB._Dialog1.InvokeRequired = True OrElse frmB._Dialog1.ErrorList.InvokeRequired = True Then
+            If frmB.InvokeRequired = True Then
                 ' Invoke blocks the calling thread until the UI thread has handled the error.
                 frmB.Invoke(New DisplayErrorCallback(AddressOf Me.DisplayError), ErrMsg, DisplayMsgWindow)
             Else

@@ -679,7 +679,7 @@ Public Class GPIOInfo
             Return
         End If
 
-        If myForm.GPIOEnabledText.InvokeRequired Then
+        If myForm.InvokeRequired Then
             Dim d As New TimeoutCallback(AddressOf InfoTimeout)
             myForm.Invoke(d, New Object() {state})
         Else
@@ -700,7 +700,7 @@ Public Class GPIOInfo
             Return
         End If
 
-        If myForm.MsgWindow.InvokeRequired Then
+        If myForm.InvokeRequired Then
             Dim d As New TimeoutCallback(AddressOf NameTimeout)
             myForm.Invoke(d, New Object() {state})
         Else

@@ -66,7 +66,7 @@ Partial Public Class ZB_DEMO1
                 If (SelectedSerialPort.IsOpen) Then
                     NBytes = SelectedSerialPort.Read(RxBuffer, 0, 100)
 
-                    If (MsgWindow.InvokeRequired = True) Then
+                    If (InvokeRequired = True) Then
                         ' Invoke waits for ParseRx to finish on the UI thread, so RxBuffer is not
                         ' overwritten by the next Read while it is still being parsed.
                         Me.Invoke(New ParseRxCallback(AddressOf ParseRx))
@@ -84,7 +84,7 @@ Partial Public Class ZB_DEMO1
                 Dim XBeeInfoForm As ZB_DEMO1
                 XBeeInfoForm = My.Application.OpenForms.Item("ZB_DEMO1")
                 If (XBeeInfoForm Is Nothing = False) Then
-                    If (XBeeInfoForm._Dialog1.InvokeRequired = True) Then
+                    If (XBeeInfoForm.InvokeRequired = True) Then
                         XBeeInfoForm.Invoke(New DisplayErrorCallback(AddressOf XBeeInfoForm.DisplayError), "Com Port Exception", False)
                         XBeeInfoForm.Invoke(New DisplayErrorCallback(AddressOf XBeeInfoForm.DisplayError), "Closing Serial Port", False)
 
