@@ -298,11 +298,11 @@ Partial Public Class ZB_DEMO1
         'Remove all devices from the target list (since we're about to start over)
         TargetSelBox.Items.Clear()
 
-        'Also set the selected node to none
-        ResetSelectedNode()
-
         'Clear out old node list
         Nodes = Nothing
+
+        'Also set the selected node to none
+        ResetSelectedNode()
     End Sub
 
     ''' <summary>
@@ -322,11 +322,11 @@ Partial Public Class ZB_DEMO1
         'Remove all devices from the target list (since we're about to start over)
         TargetSelBox.Items.Clear()
 
-        'Also set the selected node to none
-        ResetSelectedNode()
-
         'Clear out old node list
         Nodes = Nothing
+
+        'Also set the selected node to none
+        ResetSelectedNode()
     End Sub
 
 #End Region
