@@ -151,8 +151,25 @@ Public Module Ui
         Return New Byte() {&H7E, CByte(Data.Length >> 8), CByte(Data.Length And 255)}.Concat(Data).Concat({CByte(255 - (Sum And 255))}).ToArray()
     End Function
 
-    Public Function Ascii(ByVal Text As String) As Byte()
-        Return System.Text.Encoding.ASCII.GetBytes(Text)
+    ' Numbers as single bytes, strings as ASCII, Singles as the radio sends them.
+    Public Function Bytes(ByVal ParamArray Parts() As Object) As Byte()
+        Dim Out As New List(Of Byte)
+        For Each Part As Object In Parts
+            If TypeOf Part Is String Then
+                Out.AddRange(System.Text.Encoding.ASCII.GetBytes(CStr(Part)))
+            ElseIf TypeOf Part Is Single Then
+                Out.AddRange(BitConverter.GetBytes(CSng(Part)))
+            ElseIf TypeOf Part Is Byte() Then
+                Out.AddRange(DirectCast(Part, Byte()))
+            Else
+                Out.Add(CByte(Part))
+            End If
+        Next
+        Return Out.ToArray()
+    End Function
+
+    Public Function AtFrame(ByVal Command As String, ByVal ParamArray Value() As Object) As Byte()
+        Return Frame(Bytes(&H88, 1, Command, 0, Bytes(Value)))
     End Function
 
     ' Hands bytes to the receive parser as the serial read thread does, one read per chunk.
