@@ -51,6 +51,10 @@ Partial Public Class ZB_DEMO1
 
         FixToolTipControls(Me.Controls)
 
+        ' Under Mono, text added to MsgWindow before it has a handle loses its colours; reading
+        ' Handle creates the handle even while the Messages tab is hidden.
+        Dim MsgWindowHandle As IntPtr = MsgWindow.Handle
+
         ResetSelectedNode(False)
         ' A write that blocks longer than 2000 ms throws TimeoutException.
         SelectedSerialPort.WriteTimeout = 2000
