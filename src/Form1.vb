@@ -389,6 +389,10 @@ Partial Public Class ZB_DEMO1
         End If
     End Sub
 
+    ''' <summary>
+    ''' Runs every AUTO_UPDATE_TIME while Auto Updates is checked and sends read messages for the
+    ''' input pins of the selected device.
+    ''' </summary>
     Private Sub AutoUpdate(ByVal state As Object)
         If InvokeRequired Then
             Invoke(New TimerCallback(AddressOf Me.AutoUpdate), state)
