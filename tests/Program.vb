@@ -78,7 +78,7 @@ Public Module Ui
     ' The errors the dialog shows; none while it is hidden.
     Public Function Errors() As String()
         Return Read(Function()
-                        Dim d As ErrorDialog = Application.OpenForms.OfType(Of ErrorDialog)().FirstOrDefault()
+                        Dim d As ErrorDialog = Dialog()
                         If d Is Nothing OrElse Not d.Visible Then Return New String() {}
                         Return d.ErrorList.Items.Cast(Of String)().ToArray()
                     End Function)

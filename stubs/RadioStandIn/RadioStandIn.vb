@@ -5,6 +5,7 @@
 ' pin state stored below.
 Imports System.Collections.Generic
 Imports System.IO
+Imports System.Linq
 Imports System.Text
 
 Module RadioStandIn
@@ -81,11 +82,7 @@ Module RadioStandIn
             If Not ReadAll(Input, Header) Then Return Nothing
             Dim Data(Header(0) * 256 + Header(1)) As Byte      ' frame data plus the checksum
             If Not ReadAll(Input, Data) Then Return Nothing
-            Dim Sum As Integer = 0
-            For Each x As Byte In Data
-                Sum += x
-            Next
-            If Data.Length > 1 AndAlso (Sum And &HFF) = &HFF Then
+            If Data.Length > 1 AndAlso (ByteSum(Data) And &HFF) = &HFF Then
                 ReDim Preserve Data(Data.Length - 2)
                 Return Data
             End If
@@ -102,14 +99,14 @@ Module RadioStandIn
         Return True
     End Function
 
+    Private Function ByteSum(ByVal Data As IEnumerable(Of Byte)) As Integer
+        Return Data.Sum(Function(x) CInt(x))
+    End Function
+
     Private Sub Send(ByVal Data As List(Of Byte))
-        Dim Sum As Integer = 0
-        For Each x As Byte In Data
-            Sum += x
-        Next
         Dim Frame As New List(Of Byte) From {&H7E, CByte(Data.Count >> 8), CByte(Data.Count And &HFF)}
         Frame.AddRange(Data)
-        Frame.Add(CByte(&HFF - (Sum And &HFF)))
+        Frame.Add(CByte(&HFF - (ByteSum(Data) And &HFF)))
         Output.Write(Frame.ToArray(), 0, Frame.Count)
         Output.Flush()
     End Sub
