@@ -81,10 +81,10 @@ Partial Public Class ZB_DEMO1
     End Sub 'FixToolTipControls
 
     ''' <summary>
-    ''' Runs on Disposed, not FormClosing. The port is closed before the read thread is aborted, and
+    ''' Runs on FormClosing. The port is closed before the read thread is aborted, and
     ''' the first exception silently skips every later step.
     ''' </summary>
-    Private Sub ZB_DEMO1_FormClosing(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+    Private Sub ZB_DEMO1_FormClosing(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.FormClosing
         Try
             SelectedSerialPort.Close()
             ReadThread.Abort()

@@ -24,7 +24,8 @@ Public Class ProgramFixture
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Form.Invoke(New Action(AddressOf Form.Close))
-        UiThread.Join(10000)
+        ' Closing the main window ends the program: Application.Run returns.
+        If Not UiThread.Join(10000) Then Throw New Exception("Closing the main window did not end the program")
     End Sub
 End Class
 
