@@ -210,8 +210,8 @@ Module RadioStandIn
         Return Value
     End Function
 
-    Private Function IsAnalog(ByVal p As Pin) As Boolean
-        Return p.Type = &H20 OrElse p.Type = &HA3
+    Private Function IsAnalog(ByVal Type As Byte) As Boolean
+        Return Type = &H20 OrElse Type = &HA3
     End Function
 
     ' The GPIO server's five clusters; a reply holds as many records as fit the payload limit.
@@ -233,7 +233,7 @@ Module RadioStandIn
                         Rec.Add(p.Type) : Rec.Add(CByte(p.Name.Length))
                         Rec.AddRange(Encoding.ASCII.GetBytes(p.Name))
                     ElseIf Cluster = &H42 Then
-                        If Not IsAnalog(p) Then
+                        If Not IsAnalog(p.Type) Then
                             Rec.Add(&HFF)
                         ElseIf p.Units Is Nothing Then
                             Rec.Add(0)
@@ -244,7 +244,7 @@ Module RadioStandIn
                         End If
                     Else
                         Rec.Add(p.Type)
-                        If IsAnalog(p) Then Rec.AddRange(BitConverter.GetBytes(p.Value)) Else Rec.Add(CByte(p.Value))
+                        If IsAnalog(p.Type) Then Rec.AddRange(BitConverter.GetBytes(p.Value)) Else Rec.Add(CByte(p.Value))
                     End If
                     If Reply.Count + Rec.Count > Limit Then Exit For
                     Reply.AddRange(Rec)
@@ -255,7 +255,7 @@ Module RadioStandIn
                 While i + 2 < Request.Count
                     Dim Index As Byte = Request(i), Type As Byte = Request(i + 1)
                     Dim p As Pin = If(Index < Pins.Count, Pins(Index), Nothing)
-                    Dim Size As Integer = If(Type = &H20 OrElse Type = &HA3, 4, 1)
+                    Dim Size As Integer = If(IsAnalog(Type), 4, 1)
                     If i + 2 + Size > Request.Count Then Exit While
                     Dim Value As Single = If(Size = 4, BitConverter.ToSingle(Request.ToArray(), i + 2), Request(i + 2))
                     i += 2 + Size
