@@ -74,7 +74,7 @@ Public MustInherit Class BaseInfo
         'By default, don't do anything.
     End Sub
     Public Overridable Function ParseRange(ByRef Data() As Byte, ByVal DataSize As Integer, ByVal ofs As Integer) As Integer
-        ZB_DEMO1.DisplayError("Error: Type = " & Name & " does not have a range function.")
+        ZB_DEMO1.DisplayError("Error: Type = " & GPIOInfo.GPIOTypesDict(Type).Name & " does not have a range function.")
         Return ofs
     End Function
 

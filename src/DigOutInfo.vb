@@ -111,6 +111,7 @@ Public Class DigOutInfo
 
     Private Sub SetDig_Click(ByVal button As Object, ByVal e As System.EventArgs)
         Dim NewValue As Byte = GetOtherDigValue()
+        If NewValue = 255 Then Exit Sub 'GetOtherDigValue has shown the error; 255 is no pin value.
         SendWrite(NewValue)
     End Sub
 

@@ -106,9 +106,11 @@ Public Class GPIOInfo
 
                 ' Walks down from the last control so RemoveAt never shifts an index still to
                 ' be visited, and stops at ColumnCount so the first ColumnCount controls (the
-                ' first row) stay.
+                ' first row) stay. Removed controls are disposed, so their handles are released.
                 For Index As Integer = TypeInfo.Table.Controls.Count - 1 To TypeInfo.Table.ColumnCount Step -1
+                    Dim RowControl As Control = TypeInfo.Table.Controls(Index)
                     TypeInfo.Table.Controls.RemoveAt(Index)
+                    RowControl.Dispose()
                 Next
 
                 TypeInfo.Table.ResumeLayout()

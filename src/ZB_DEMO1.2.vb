@@ -81,14 +81,17 @@ Partial Public Class ZB_DEMO1
     End Sub 'FixToolTipControls
 
     ''' <summary>
-    ''' Runs on FormClosing. The port is closed before the read thread is aborted, and
-    ''' the first exception silently skips every later step.
+    ''' Runs on FormClosing. The port is closed before the read thread is aborted; an
+    ''' exception from closing the port is dropped, and any later one skips the steps after it.
     ''' </summary>
     Private Sub ZB_DEMO1_FormClosing(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.FormClosing
         Try
             SelectedSerialPort.Close()
+        Catch ex As System.Exception
+        End Try
+        Try
             ReadThread.Abort()
-            PingTimer.Dispose()
+            If PingTimer IsNot Nothing Then PingTimer.Dispose() 'Nothing until the first ping.
             XBeeTimer.Dispose()
             ResetSelectedNode(False)
             _Dialog1.Dispose()
@@ -129,8 +132,8 @@ Partial Public Class ZB_DEMO1
             debugbox.Text = "Opening Port " & ComPortsBox.SelectedItem
 
             SelectedSerialPort.PortName = CStr(ComPortsBox.SelectedItem)
-            ' A non-numeric entry throws here; the outer Catch only clears debugbox and the
-            ' buttons are still re-enabled below.
+            ' A non-numeric entry throws here; the outer Catch shows the error, clears debugbox
+            ' and the buttons are still re-enabled below.
             SelectedSerialPort.BaudRate = CInt(Baud.Text)
             ' Text matching no case leaves the previous handshake setting in place; the same
             ' applies to parity below.
@@ -176,6 +179,7 @@ Partial Public Class ZB_DEMO1
                 debugbox.Text = Nothing
             End Try
         Catch ex As System.Exception
+            DisplayError("Error: " & ex.Message, False)
             debugbox.Text = Nothing
         End Try
 
@@ -201,12 +205,14 @@ Partial Public Class ZB_DEMO1
 
         ComPortsBox.Items.Clear()
 
-        For Each sPortName As String In My.Computer.Ports.SerialPortNames
+        ' Ordered by the name before the trailing number, then by that number (its length, then
+        ' its digits), so COM2 comes before COM10.
+        Dim PortNames As New List(Of String)(My.Computer.Ports.SerialPortNames)
+        Dim SortKey As Func(Of String, String) = Function(p) p.TrimEnd("0123456789".ToCharArray()) & vbNullChar & p.Length.ToString("D3") & p
+        PortNames.Sort(Function(a, b) String.CompareOrdinal(SortKey(a), SortKey(b))) 'the rabbit platform complains if the com port list is not in numerical order
+        For Each sPortName As String In PortNames
             ComPortsBox.Items.Add(sPortName)
         Next
-
-        ' Sorted orders by text, so COM10 comes before COM2.
-        ComPortsBox.Sorted = True 'the rabbit platform complains if the com port list is not in numerical order
 
         ComPortsBox.SelectedItem = tmp
 

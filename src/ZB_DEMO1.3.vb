@@ -78,6 +78,7 @@ Partial Public Class ZB_DEMO1
             Catch ex As InvalidOperationException
             Catch exio As System.IO.IOException
             Catch exto As System.TimeoutException
+            Catch exab As ThreadAbortException 'The form is closing; the abort ends the thread.
             Catch ex As Exception
                 ' Any other exception is reported through the open form instance, and the port is
                 ' closed on that form's UI thread.
