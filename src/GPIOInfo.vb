@@ -563,8 +563,7 @@ Public Class GPIOInfo
             Count += Size
             MsgStatusData = New TxStatusData()
             MsgStatusData.MsgTimer = pin.RangeTimer
-            ' Range and read requests use the name timeout, 4000 ms.
-            MsgStatusData.MsgTime = GPIOInfo.TIMEOUT_NAME_TIME
+            MsgStatusData.MsgTime = BaseInfo.TIMEOUT_ANA_RANGE_TIME
             MsgList.Add(MsgStatusData)
         Next
 
@@ -628,7 +627,7 @@ Public Class GPIOInfo
             Count += Size
             MsgStatusData = New TxStatusData()
             MsgStatusData.MsgTimer = pin.ReadTimer
-            MsgStatusData.MsgTime = GPIOInfo.TIMEOUT_NAME_TIME
+            MsgStatusData.MsgTime = BaseInfo.TIMEOUT_READ_TIME
             MsgList.Add(MsgStatusData)
         Next
 

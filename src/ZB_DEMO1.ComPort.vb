@@ -45,9 +45,7 @@ Partial Public Class ZB_DEMO1
         TI = New GPIOInfo.TypeInfo() : TI.Name = "Analog In" : TI.Table = AnaInTable : TI.Tab = GPIOAnaInTab
         GPIOInfo.GPIOTypesDict.Add(163, TI)
         TI = New GPIOInfo.TypeInfo() : TI.Name = "Invalid" : TI.Table = Nothing : TI.Tab = Nothing
-        ' Dictionary.Add throws ArgumentException on a duplicate key, so XBEE_MINOR_VERSION_MASK
-        ' must differ from every code added above.
-        GPIOInfo.GPIOTypesDict.Add(XBEE_MINOR_VERSION_MASK, TI)
+        GPIOInfo.GPIOTypesDict.Add(GPIOInfo.GPIO_TYPE_INVALID, TI)
 
         FixToolTipControls(Me.Controls)
 

@@ -7,7 +7,7 @@ Partial Public Class ZB_DEMO1
 
     Private Const AUTO_UPDATE_TIME As Integer = 1000
     ''' <summary>
-    ''' Used both for the wait after a ping timeout and as the reply wait for the info request.
+    ''' Time from a pong or a ping timeout until the button shows "Send Ping" again.
     ''' </summary>
     Private Const PING_RESTORE_TIME As Integer = 3000
     ''' <summary>
@@ -602,7 +602,7 @@ Partial Public Class ZB_DEMO1
         End If
 
         'Do an initial info look-up for the new-now selected node.
-        SendZB_Tx_Cmd(&H40, &HDB, {0}, SelectedInfo.InfoTimer, PING_RESTORE_TIME)
+        SendZB_Tx_Cmd(GPIOInfo.GPIO_CLUST_INFO, GPIOInfo.ENDPOINT_GPIO, {0}, SelectedInfo.InfoTimer, GPIOInfo.TIMEOUT_INFO_TIME)
         DisplayMessage("Sending Info Message")
         GPIOEnabledText.Text = "checking..." 'Tell the user that the system is sort of waiting for information.
     End Sub

@@ -208,8 +208,8 @@ Partial Public Class ZB_DEMO1
     ' XBee node stuff
     Public SelectedInfo As New GPIOInfo
 
-    ' indicates timeout status for each node
-    Private ConfirmTxTimers(XBEE_TYPE_COORDINATOR - 1) As TxStatusTimeouts
+    ' indicates timeout status for each frame id
+    Private ConfirmTxTimers(255) As TxStatusTimeouts
 
     ' Thread for calling data reading functions
     Private ReadThread As New Thread(AddressOf Me.ZBReadCommPort)
