@@ -56,7 +56,7 @@ Public Class AnaOutInfo
         NewBytes(1) = Type
         Buffer.BlockCopy(BitConverter.GetBytes(CSng(NewValue)), 0, NewBytes, 2, 4)
         WriteTimer.Change(-1, -1) 'Disable the timer.
-        ZB_DEMO1.SendZB_Tx_Cmd(&H44, 219, NewBytes, WriteTimer, TIMEOUT_WRITE_TIME)
+        ZB_DEMO1.SendZB_Tx_Cmd(GPIOInfo.GPIO_CLUST_WRITE, GPIOInfo.ENDPOINT_GPIO, NewBytes, WriteTimer, TIMEOUT_WRITE_TIME)
         ZB_DEMO1.DisplayMessage("Sending Write Message")
         ZB_DEMO1.DisplayMessage("Index = " & Index & " New value = " & ValueText())
     End Sub

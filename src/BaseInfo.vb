@@ -59,7 +59,7 @@ Public MustInherit Class BaseInfo
         ' Stop any pending expiry before the new send so it cannot be reported against this
         ' request.
         ReadTimer.Change(-1, -1) 'Disable the timer.
-        ZB_DEMO1.SendZB_Tx_Cmd(&H43, 219, New Byte() {Index}, ReadTimer, TIMEOUT_READ_TIME)
+        ZB_DEMO1.SendZB_Tx_Cmd(GPIOInfo.GPIO_CLUST_READ, GPIOInfo.ENDPOINT_GPIO, New Byte() {Index}, ReadTimer, TIMEOUT_READ_TIME)
         ZB_DEMO1.DisplayMessage("Sending Read Message")
         ZB_DEMO1.DisplayMessage("Index = " & Index)
     End Sub

@@ -25,9 +25,9 @@ Public Class DigInfo
     Public Overrides Function ValueText() As String
         ' Type 129 displays as a digital level and 130 as switch text. Any other type shows
         ' "Error".
-        If Type = 129 Then
+        If Type = GPIOInfo.GPIO_TYPE_DIGITAL_IN Then
             Return DigText(Value)
-        ElseIf Type = 130 Then
+        ElseIf Type = GPIOInfo.GPIO_TYPE_SWITCH_IN Then
             Return SwitchText(Value)
         Else
             Return "Error"
@@ -53,19 +53,19 @@ Public Class DigInfo
     End Function
 
     Public Function DigText(ByVal Value As Byte) As String
-        If Value = 0 Then Return "LOW"
-        If Value = 1 Then Return "HIGH"
-        If Value = 2 Then Return "TRI"
+        If Value = GPIOInfo.GPIO_VALUE_LOW Then Return "LOW"
+        If Value = GPIOInfo.GPIO_VALUE_HIGH Then Return "HIGH"
+        If Value = GPIOInfo.GPIO_VALUE_TRI Then Return "TRI"
         Return "Error"
     End Function
     Public Function LEDText(ByVal Value As Byte) As String
-        If Value = 0 Then Return "OFF"
-        If Value = 1 Then Return "ON"
+        If Value = GPIOInfo.GPIO_VALUE_OFF Then Return "OFF"
+        If Value = GPIOInfo.GPIO_VALUE_ON Then Return "ON"
         Return "Error"
     End Function
     Public Function SwitchText(ByVal Value As Byte) As String
-        If Value = 0 Then Return "Open"
-        If Value = 1 Then Return "Closed"
+        If Value = GPIOInfo.GPIO_VALUE_OPEN Then Return "Open"
+        If Value = GPIOInfo.GPIO_VALUE_CLOSED Then Return "Closed"
         Return "Error"
     End Function
 
@@ -77,18 +77,18 @@ Public Class DigInfo
     Protected Function GetOtherDigValue() As Byte
         'Because this is a one bit value with two values, it returns the other one
         Select Case Type
-            Case 1
-                If Value = 0 Then Return 1
-                If Value = 1 Then Return 0
-            Case 2
-                If Value = 0 Then Return 1
-                If Value = 1 Then Return 0
-            Case 16
-                If Value = 0 Then Return 2
-                If Value = 2 Then Return 0
-            Case 17
-                If Value = 1 Then Return 2
-                If Value = 2 Then Return 1
+            Case GPIOInfo.GPIO_TYPE_DIGITAL_OUT
+                If Value = GPIOInfo.GPIO_VALUE_LOW Then Return GPIOInfo.GPIO_VALUE_HIGH
+                If Value = GPIOInfo.GPIO_VALUE_HIGH Then Return GPIOInfo.GPIO_VALUE_LOW
+            Case GPIOInfo.GPIO_TYPE_LED_OUT
+                If Value = GPIOInfo.GPIO_VALUE_OFF Then Return GPIOInfo.GPIO_VALUE_ON
+                If Value = GPIOInfo.GPIO_VALUE_ON Then Return GPIOInfo.GPIO_VALUE_OFF
+            Case GPIOInfo.GPIO_TYPE_SINK_OUT
+                If Value = GPIOInfo.GPIO_VALUE_LOW Then Return GPIOInfo.GPIO_VALUE_TRI
+                If Value = GPIOInfo.GPIO_VALUE_TRI Then Return GPIOInfo.GPIO_VALUE_LOW
+            Case GPIOInfo.GPIO_TYPE_SOURCE_OUT
+                If Value = GPIOInfo.GPIO_VALUE_HIGH Then Return GPIOInfo.GPIO_VALUE_TRI
+                If Value = GPIOInfo.GPIO_VALUE_TRI Then Return GPIOInfo.GPIO_VALUE_HIGH
             Case Else
                 ZB_DEMO1.DisplayError("Error: unrecognized type(" & Type & ") in GetOtherDigValue.", True)
                 Return 255

@@ -36,7 +36,7 @@ Public Class DigOutInfo
     End Sub
 
     Public Overrides Function ValueText() As String
-        If Type = 2 Then
+        If Type = GPIOInfo.GPIO_TYPE_LED_OUT Then
             Return LEDText(Value)
         Else
             Return DigText(Value)
@@ -57,7 +57,7 @@ Public Class DigOutInfo
         Dim OtherValue As Byte = GetOtherDigValue()
 
         'Displays the value
-        If Type = 2 Then
+        If Type = GPIOInfo.GPIO_TYPE_LED_OUT Then
             ValueLabel.Text = LEDText(Value)
             SetButton.Text = "Set " & LEDText(OtherValue)
         Else
@@ -93,7 +93,7 @@ Public Class DigOutInfo
         ' the button offers the previous one.
         Dim SavedValue As Byte = Value
         Value = CByte(NewValue)
-        If Type = 2 Then
+        If Type = GPIOInfo.GPIO_TYPE_LED_OUT Then
             ValueLabel.Text = LEDText(NewValue)
             SetButton.Text = "Set " & LEDText(SavedValue)
         Else
@@ -104,7 +104,7 @@ Public Class DigOutInfo
         SetButton.Enabled = False
         WriteTimer.Change(-1, -1) 'Disable the timer.
         ' Three-byte payload: index, type, new value.
-        ZB_DEMO1.SendZB_Tx_Cmd(&H44, 219, New Byte() {Index, Type, CByte(NewValue)}, WriteTimer, TIMEOUT_WRITE_TIME)
+        ZB_DEMO1.SendZB_Tx_Cmd(GPIOInfo.GPIO_CLUST_WRITE, GPIOInfo.ENDPOINT_GPIO, New Byte() {Index, Type, CByte(NewValue)}, WriteTimer, TIMEOUT_WRITE_TIME)
         ZB_DEMO1.DisplayMessage("Sending Write Message")
         ZB_DEMO1.DisplayMessage("Index = " & Index & " New value = " & ValueText())
     End Sub

@@ -66,7 +66,7 @@ Public Class TriOutInfo
         SetButton2.Tag = Value2
         SetButton2.Enabled = False
         WriteTimer.Change(-1, -1) 'Disable the timer.
-        ZB_DEMO1.SendZB_Tx_Cmd(&H44, 219, New Byte() {Index, Type, CByte(NewValue)}, WriteTimer, TIMEOUT_WRITE_TIME)
+        ZB_DEMO1.SendZB_Tx_Cmd(GPIOInfo.GPIO_CLUST_WRITE, GPIOInfo.ENDPOINT_GPIO, New Byte() {Index, Type, CByte(NewValue)}, WriteTimer, TIMEOUT_WRITE_TIME)
         ZB_DEMO1.DisplayMessage("Sending Write Message")
         ZB_DEMO1.DisplayMessage("Index = " & Index & " New value = " & ValueText())
     End Sub
@@ -126,25 +126,25 @@ Public Class TriOutInfo
         SendWrite(NewValue)
     End Sub
     Private Sub TriValues(ByVal Value As Byte, ByRef Value1 As Byte, ByRef Value2 As Byte)
-        If Value = 0 Then
-            Value1 = 2      ' Convert from class values to the serial values
-            Value2 = 1
-        ElseIf Value = 1 Then
-            Value1 = 0
-            Value2 = 2
-        ElseIf Value = 2 Then
-            Value1 = 0
-            Value2 = 1
+        If Value = GPIOInfo.GPIO_VALUE_LOW Then
+            Value1 = GPIOInfo.GPIO_VALUE_TRI      ' Convert from class values to the serial values
+            Value2 = GPIOInfo.GPIO_VALUE_HIGH
+        ElseIf Value = GPIOInfo.GPIO_VALUE_HIGH Then
+            Value1 = GPIOInfo.GPIO_VALUE_LOW
+            Value2 = GPIOInfo.GPIO_VALUE_TRI
+        ElseIf Value = GPIOInfo.GPIO_VALUE_TRI Then
+            Value1 = GPIOInfo.GPIO_VALUE_LOW
+            Value2 = GPIOInfo.GPIO_VALUE_HIGH
         Else
             ZB_DEMO1.DisplayError("Error: TriText received invalid value")
-            Value1 = 0
-            Value2 = 2
+            Value1 = GPIOInfo.GPIO_VALUE_LOW
+            Value2 = GPIOInfo.GPIO_VALUE_TRI
         End If
     End Sub
     Private Function TriText(ByVal Value As Byte) As String
-        If Value = 0 Then Return "LOW"
-        If Value = 1 Then Return "HIGH"
-        If Value = 2 Then Return "TRI"
+        If Value = GPIOInfo.GPIO_VALUE_LOW Then Return "LOW"
+        If Value = GPIOInfo.GPIO_VALUE_HIGH Then Return "HIGH"
+        If Value = GPIOInfo.GPIO_VALUE_TRI Then Return "TRI"
 
 
         ZB_DEMO1.DisplayError("Error: TriText received invalid value")

@@ -25,25 +25,25 @@ Partial Public Class ZB_DEMO1
         GPIOInfo.GPIOTypesDict = New Dictionary(Of Integer, GPIOInfo.TypeInfo)
         Dim TI As New GPIOInfo.TypeInfo
         TI.Name = "Disabled" : TI.Table = Nothing : TI.Tab = Nothing
-        GPIOInfo.GPIOTypesDict.Add(0, TI)
+        GPIOInfo.GPIOTypesDict.Add(GPIOInfo.GPIO_TYPE_DISABLED, TI)
         TI = New GPIOInfo.TypeInfo() : TI.Name = "Digital Out" : TI.Table = DigOutTable : TI.Tab = GPIODigOutTab
-        GPIOInfo.GPIOTypesDict.Add(1, TI)
+        GPIOInfo.GPIOTypesDict.Add(GPIOInfo.GPIO_TYPE_DIGITAL_OUT, TI)
         TI = New GPIOInfo.TypeInfo() : TI.Name = "LED" : TI.Table = LEDTable : TI.Tab = GPIOLEDTab
-        GPIOInfo.GPIOTypesDict.Add(2, TI)
+        GPIOInfo.GPIOTypesDict.Add(GPIOInfo.GPIO_TYPE_LED_OUT, TI)
         TI = New GPIOInfo.TypeInfo() : TI.Name = "Sink Out" : TI.Table = DigOutTable : TI.Tab = GPIODigOutTab
-        GPIOInfo.GPIOTypesDict.Add(16, TI)
+        GPIOInfo.GPIOTypesDict.Add(GPIOInfo.GPIO_TYPE_SINK_OUT, TI)
         TI = New GPIOInfo.TypeInfo() : TI.Name = "Source Out" : TI.Table = DigOutTable : TI.Tab = GPIODigOutTab
-        GPIOInfo.GPIOTypesDict.Add(17, TI)
+        GPIOInfo.GPIOTypesDict.Add(GPIOInfo.GPIO_TYPE_SOURCE_OUT, TI)
         TI = New GPIOInfo.TypeInfo() : TI.Name = "Tri-State" : TI.Table = DigOutTable : TI.Tab = GPIODigOutTab
-        GPIOInfo.GPIOTypesDict.Add(18, TI)
+        GPIOInfo.GPIOTypesDict.Add(GPIOInfo.GPIO_TYPE_TRISTATE_OUT, TI)
         TI = New GPIOInfo.TypeInfo() : TI.Name = "Analog Out" : TI.Table = AnaOutTable : TI.Tab = GPIOAnaOutTab
-        GPIOInfo.GPIOTypesDict.Add(32, TI)
+        GPIOInfo.GPIOTypesDict.Add(GPIOInfo.GPIO_TYPE_ANALOG_OUT, TI)
         TI = New GPIOInfo.TypeInfo() : TI.Name = "Digital In" : TI.Table = DigInTable : TI.Tab = GPIODigInTab
-        GPIOInfo.GPIOTypesDict.Add(129, TI)
+        GPIOInfo.GPIOTypesDict.Add(GPIOInfo.GPIO_TYPE_DIGITAL_IN, TI)
         TI = New GPIOInfo.TypeInfo() : TI.Name = "Switch" : TI.Table = SwitchTable : TI.Tab = GPIOSwitchTab
-        GPIOInfo.GPIOTypesDict.Add(130, TI)
+        GPIOInfo.GPIOTypesDict.Add(GPIOInfo.GPIO_TYPE_SWITCH_IN, TI)
         TI = New GPIOInfo.TypeInfo() : TI.Name = "Analog In" : TI.Table = AnaInTable : TI.Tab = GPIOAnaInTab
-        GPIOInfo.GPIOTypesDict.Add(163, TI)
+        GPIOInfo.GPIOTypesDict.Add(GPIOInfo.GPIO_TYPE_ANALOG_IN, TI)
         TI = New GPIOInfo.TypeInfo() : TI.Name = "Invalid" : TI.Table = Nothing : TI.Tab = Nothing
         GPIOInfo.GPIOTypesDict.Add(GPIOInfo.GPIO_TYPE_INVALID, TI)
 
@@ -55,7 +55,7 @@ Partial Public Class ZB_DEMO1
 
         ResetSelectedNode(False)
         ' A write that blocks longer than 2000 ms throws TimeoutException.
-        SelectedSerialPort.WriteTimeout = 2000
+        SelectedSerialPort.WriteTimeout = SERIAL_TIMEOUT
         ' Started last, after the timers, the pin type table and the write timeout are set up.
         ReadThread.Start()
     End Sub
@@ -157,12 +157,12 @@ Partial Public Class ZB_DEMO1
                 SelectedSerialPort.Open()
                 ' Restarts the receive parser so bytes from the new port are not read as the tail
                 ' of an older frame.
-                ParseState = 0
+                ParseState = XBEE_PARSE_START
                 debugbox.Text = SelectedSerialPort.PortName
 
                 SendZB_AT_Cmd("HV", Nothing)
                 'give the XBee time to respond
-                XBeeTimer.Change(2000, -1)
+                XBeeTimer.Change(XBEE_TIMEOUT_TIME, -1)
 
                 ' These queries are sent straight after HV without waiting for replies.
                 SendZB_AT_Cmd("VR", Nothing)

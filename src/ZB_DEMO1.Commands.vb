@@ -232,7 +232,7 @@ Partial Public Class ZB_DEMO1
         index = Add_UInt16_Reverse(message, index, Nodes(SelectedNode)._MY)
 
         'Load in other message information
-        index = Add_Byte(message, index, &HDA) 'Source endpoint
+        index = Add_Byte(message, index, GPIOInfo.ENDPOINT_RESPONSE) 'Source endpoint
         index = Add_Byte(message, index, DestEndpoint)
         index = Add_UInt16_Reverse(message, index, ClusterID)
         index = Add_Byte(message, index, &HC1) 'Profile ID
@@ -345,7 +345,7 @@ Partial Public Class ZB_DEMO1
             message = "PING/PONG"
             ' No timeout list is passed, so a transmit failure only reports an error and the ping
             ' timer below still runs.
-            SendZB_Tx_Cmd(&H12, &HE8, System.Text.Encoding.ASCII.GetBytes(message))
+            SendZB_Tx_Cmd(XBEE_DATA_CLUST_SERIAL_LOOPBACK, XBEE_ENDPOINT_DATA, System.Text.Encoding.ASCII.GetBytes(message))
 
             DisplayMessage("Sending Ping/Pong Message")
 

@@ -123,23 +123,23 @@ Partial Public Class ZB_DEMO1
         For i = 0 To (NBytes - 1)
             b = RxBuffer(i)
             Select Case ParseState
-                Case 0  'Find Start of Message
+                Case XBEE_PARSE_START  'Find Start of Message
                     If (b = &H7E) Then
                         RxData(0) = &H7E
-                        ParseState = 1
+                        ParseState = XBEE_PARSE_SIZE0
                     Else
                         ' Bytes outside a frame are reported and dropped until the next 0x7E start
                         ' byte.
                         DisplayError("Disregarding Byte = " + b.ToString, True)
                     End If
-                Case 1  'Length Byte 1
+                Case XBEE_PARSE_SIZE0  'Length Byte 1
                     ' The length is big-endian. For example, bytes 0x00 0x12 give 18 bytes of
                     ' frame data.
                     total_bytes = b * 256
                     RxData(1) = b
-                    ParseState = 2
-                Case 2  'Length Byte 2
-                    ParseState = 3
+                    ParseState = XBEE_PARSE_SIZE1
+                Case XBEE_PARSE_SIZE1  'Length Byte 2
+                    ParseState = XBEE_PARSE_DATA
                     RxData(2) = b
                     ' The checksum and byte count restart here, so nothing from a bad or earlier
                     ' frame carries over.
@@ -153,7 +153,7 @@ Partial Public Class ZB_DEMO1
                     End If
                     DisplayMessage("")
                     DisplayMessage("-----Msg Rxd (" + (total_bytes + 4).ToString + ")------", Drawing.Color.Blue)
-                Case 3  'Frame data and checksum
+                Case XBEE_PARSE_DATA  'Frame data and checksum
                     If (rx_count < total_bytes) Then
                         RxData(rx_count + 3) = b
                         ' The checksum is the frame data bytes summed modulo 256. For example,
@@ -180,7 +180,7 @@ Partial Public Class ZB_DEMO1
                         End If
                         ' The state returns to searching for a start byte whether or not the
                         ' checksum matched.
-                        ParseState = 0
+                        ParseState = XBEE_PARSE_START
                     End If
                     rx_count += 1
             End Select
@@ -350,7 +350,7 @@ Partial Public Class ZB_DEMO1
         End If
 
         ' Join messages are accepted from any source, before the selected-node filter below.
-        If (DestinationEndpoint = &HE8 And ClusterID = &H95) Then   'New node join message
+        If (DestinationEndpoint = XBEE_ENDPOINT_DATA And ClusterID = XBEE_DATA_CLUST_JOIN_MSG) Then   'New node join message
             DisplayMessage("Received Join Message")
             ' The join payload has 18 fixed bytes plus the NI string with its terminator.
             If (payload_len < 18) Then
@@ -405,10 +405,10 @@ Partial Public Class ZB_DEMO1
             DisplayMessage("Ignoring- profile doesn't match Digi profile")
             Return
 
-        ElseIf (DestinationEndpoint = &HDA) Then
+        ElseIf (DestinationEndpoint = GPIOInfo.ENDPOINT_RESPONSE) Then
             'Packet from selected XBee
             Select Case ClusterID
-                Case &H11
+                Case XBEE_DATA_CLUST_SERIAL_DATA
                     ' Only an exact "PING/PONG" payload counts as a reply. Other cluster 0x11
                     ' payloads are dropped silently.
                     If (System.Text.Encoding.Default.GetString(PayLoad_data) = "PING/PONG") Then
@@ -536,20 +536,20 @@ Partial Public Class ZB_DEMO1
         End If
 
         Select Case data(1)
-            Case &H0
+            Case XBEE_MODEM_HW_RESET
                 status = "Hardware Reset"
-            Case &H1
+            Case XBEE_MODEM_WATCHDOG_RESET
                 status = "Watchdog Timer Reset"
 
-            Case &H2
+            Case XBEE_MODEM_ASSOCIATION
                 status = "Association"
-            Case &H3
+            Case XBEE_MODEM_DISASSOCIATION
                 status = "Disassociation"
-            Case &H4
+            Case XBEE_MODEM_SYNCHRONIZATION_LOST
                 status = "Synchronization Lost"
-            Case &H5
+            Case XBEE_MODEM_COORDINATOR_REALIGNMENT
                 status = "Coordinator Realignment"
-            Case &H6
+            Case XBEE_MODEM_COORDINATOR_STARTED
                 status = "Coordinator Started"
             Case Else
                 DisplayError("Modem Status unrecognized.  Status = " + data(1).ToString, True)
@@ -636,13 +636,13 @@ Partial Public Class ZB_DEMO1
                     str = "ZNET 2.5"
                     ' ZB_MAX_DATA_SIZE depends on the protocol found here: 72 for ZNET and 80 for
                     ' ZB.
-                    ZB_MAX_DATA_SIZE = 72
+                    ZB_MAX_DATA_SIZE = ZNET_MAX_PAYLOAD
                 ElseIf (u16 And XBEE_PROTOCOL_MASK) = XBEE_PROTOCOL_ZB Then
                     str = "ZB"
                     If (u16 And 0) Then
-                        ZB_MAX_DATA_SIZE = 72
+                        ZB_MAX_DATA_SIZE = ZNET_MAX_PAYLOAD
                     Else
-                        ZB_MAX_DATA_SIZE = 80
+                        ZB_MAX_DATA_SIZE = ZB_MAX_PAYLOAD
                     End If
 
                 Else
