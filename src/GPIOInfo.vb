@@ -494,7 +494,7 @@ Public Class GPIOInfo
             Data(I) = Index
             ' Index ends at Count, which never exceeds IOCount (at most 255), so the Byte
             ' increment cannot overflow.
-            Index += CByte(1)
+            Index += 1
         Next
         ' The previous name timer is disposed before being replaced so only one name timeout
         ' is ever pending. Start is passed as the timer state.
@@ -550,7 +550,7 @@ Public Class GPIOInfo
                 List.Clear()
                 MsgList.Clear()
                 Count = 0
-                First = CByte(255)
+                First = 255
             End If
 
             If First = 255 Then
@@ -614,7 +614,7 @@ Public Class GPIOInfo
                 List.Clear()
                 MsgList.Clear()
                 Count = 0
-                First = CByte(255)
+                First = 255
             End If
 
             If First = 255 Then

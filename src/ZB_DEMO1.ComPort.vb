@@ -5,10 +5,6 @@ Imports System.ComponentModel
 Partial Public Class ZB_DEMO1
     Inherits System.Windows.Forms.Form
 
-#Region " Windows Form Designer generated code "
-
-#End Region
-
     Private Sub ZB_DEMO1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         RefreshPortList()
         SendPing.Tag = True 'enable sendping button
@@ -61,15 +57,15 @@ Partial Public Class ZB_DEMO1
     End Sub
 
     Private Sub FixToolTipControls(ByRef oControlCollection As Object)
-        Dim SleepText As String
+        Dim TipText As String
         For Each IterationControl As System.Windows.Forms.Control In oControlCollection
 
-            SleepText = ToolTip1.GetToolTip(IterationControl)
-            If SleepText <> "" Then
+            TipText = ToolTip1.GetToolTip(IterationControl)
+            If TipText <> "" Then
                 ' Only a period followed by two spaces starts a new line; sentences separated by a
                 ' single space stay on one line.
-                SleepText = SleepText.Replace(".  ", "." & vbCrLf)
-                ToolTip1.SetToolTip(IterationControl, SleepText)
+                TipText = TipText.Replace(".  ", "." & vbCrLf)
+                ToolTip1.SetToolTip(IterationControl, TipText)
             End If
 
             ' Recurses into child controls so tooltips on controls inside group boxes and panels

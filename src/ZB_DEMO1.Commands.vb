@@ -5,14 +5,11 @@ Imports System.Runtime.InteropServices
 Partial Public Class ZB_DEMO1
     Inherits System.Windows.Forms.Form
 
+    ' Minimum wait before gui decides to Auto Update (in milliseconds)
     Private Const AUTO_UPDATE_TIME As Integer = 1000
-    ''' <summary>
-    ''' Time from a pong or a ping timeout until the button shows "Send Ping" again.
-    ''' </summary>
+    ' amount of time to wait to restore ping data from ping timeout and response
     Private Const PING_RESTORE_TIME As Integer = 3000
-    ''' <summary>
-    ''' Time from sending a ping until the button shows "Timeout!".
-    ''' </summary>
+    ' amount of time to wait for Ping Response before reporting a Ping Test Failure
     Private Const PING_WAIT_TIME As Integer = 5000
 
     Private startTime As DateTime 'Used in debug message functions to keep track of time
@@ -62,7 +59,6 @@ Partial Public Class ZB_DEMO1
         Dim frameId As Byte
         Dim totalFrameSize As Integer
         Dim i As Integer = 0
-        Dim ck As Byte
 
         ' Send the message to the serial port.
         frameId = NextFrameId()
@@ -117,17 +113,13 @@ Partial Public Class ZB_DEMO1
         Const MIN_TX_SPACING As Double = 30
 
         Try
-            If 1 Then
-                Dim time_diff As TimeSpan = DateTime.Now - last_tx_time
-                ' Writes are kept at least 30 ms apart. For example, 12 ms after the last write
-                ' this sleeps 18 ms, blocking the calling thread, which is the UI thread for
-                ' button handlers.
-                If time_diff.TotalMilliseconds < MIN_TX_SPACING Then
-                    'Tx needs to be time spaced
-                    System.Threading.Thread.Sleep(MIN_TX_SPACING - time_diff.TotalMilliseconds)
-                End If
-
-
+            Dim time_diff As TimeSpan = DateTime.Now - last_tx_time
+            ' Writes are kept at least 30 ms apart. For example, 12 ms after the last write
+            ' this sleeps 18 ms, blocking the calling thread, which is the UI thread for
+            ' button handlers.
+            If time_diff.TotalMilliseconds < MIN_TX_SPACING Then
+                'Tx needs to be time spaced
+                System.Threading.Thread.Sleep(MIN_TX_SPACING - time_diff.TotalMilliseconds)
             End If
             If SelectedSerialPort.IsOpen = False Then
                 'If the COM port was not successfully opened, display error and indicate failure
@@ -136,7 +128,7 @@ Partial Public Class ZB_DEMO1
                 Return True
             End If
 
-            SelectedSerialPort.Write(TxBuf, 0 + offset, NB)
+            SelectedSerialPort.Write(TxBuf, offset, NB)
             ' Only a successful write resets the spacing clock. last_tx_time is kept across all
             ' calls on this form.
             last_tx_time = DateTime.Now
@@ -206,7 +198,6 @@ Partial Public Class ZB_DEMO1
         ' checksum). So this 101-byte buffer holds a payload of at most 77 bytes.
         Dim message(100) As Byte
         Dim index As Integer = 0
-        Dim temp_array(4) As Byte
         Dim frameId As Byte
 
         ' A frame id is drawn before the node check below, so one is used up even when nothing is
@@ -261,7 +252,7 @@ Partial Public Class ZB_DEMO1
 
     End Sub
 
-    Private Function CalcCKS(ByRef Vector() As Byte)
+    Private Function CalcCKS(ByRef Vector() As Byte) As Byte
         Dim cks As Integer = 0
         'Check sum is calculated by adding all of the bytes in the message, including length bytes.
         Dim length As Integer = Vector(1) * 256 + Vector(2)
@@ -277,8 +268,7 @@ Partial Public Class ZB_DEMO1
         Next i
         ' Example: summing 0x08, 0x01, 0x4E and 0x44 gives 0x9B, so the checksum is 0xFF - 0x9B =
         ' 0x64.
-        Dim returnedValue As Byte = (&HFF) - cks
-        Return returnedValue
+        Return &HFF - cks
     End Function
 
 #Region "Print XBEE Data"

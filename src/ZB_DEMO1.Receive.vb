@@ -234,7 +234,7 @@ Partial Public Class ZB_DEMO1
                     ' Only printable ASCII from 0x20 to 0x7E is shown. Every other byte prints as
                     ' '.'.
                     If (buf(i) > &H1F And buf(i) < &H7F) Then
-                        s2 = s2 + CStr(Chr(buf(i)))
+                        s2 = s2 + Chr(buf(i))
                     Else
                         s2 = s2 + "."
                     End If
@@ -358,7 +358,7 @@ Partial Public Class ZB_DEMO1
                 Return
             End If
 
-            Dim NI_StrSize As Object
+            Dim NI_StrSize As Integer
             ' The NI size includes the terminator, so one byte fewer is decoded. For example,
             ' "ABC" plus terminator gives a 22-byte payload, NI_StrSize 4 and 3 characters read.
             NI_StrSize = payload_len - 18
@@ -639,11 +639,7 @@ Partial Public Class ZB_DEMO1
                     ZB_MAX_DATA_SIZE = ZNET_MAX_PAYLOAD
                 ElseIf (u16 And XBEE_PROTOCOL_MASK) = XBEE_PROTOCOL_ZB Then
                     str = "ZB"
-                    If (u16 And 0) Then
-                        ZB_MAX_DATA_SIZE = ZNET_MAX_PAYLOAD
-                    Else
-                        ZB_MAX_DATA_SIZE = ZB_MAX_PAYLOAD
-                    End If
+                    ZB_MAX_DATA_SIZE = ZB_MAX_PAYLOAD
 
                 Else
                     str = "Unknown"
@@ -722,7 +718,7 @@ Partial Public Class ZB_DEMO1
             Dim Status As Byte
             Dim Reserved As UInt16
             Dim ManufacturerID As UInt16
-            Dim NI_StrSize As Object
+            Dim NI_StrSize As Integer
             Dim str_temp As String
             Dim i_temp As Integer
 

@@ -158,12 +158,6 @@ Partial Public Class ZB_DEMO1
     ' Value is pretty conservative, timeouts should generally be thrown much faster than this.
     Private Const XBEE_TIMEOUT_TIME As Integer = 2000
 
-    ' Minimum wait before gui decides to Auto Update (in milliseconds)
-
-    ' amount of time to wait to restore ping data from ping timeout and response
-
-    ' amount of time to wait for Ping Response before reporting a Ping Test Failure
-
     ' Class variables
     Protected Const XBEE_PARSE_START As Integer = 0
     ''' <summary>
@@ -199,8 +193,6 @@ Partial Public Class ZB_DEMO1
     ' number of milliseconds to wait for serial port timeout
     Private Const SERIAL_TIMEOUT As Integer = 2000
 
-    ' contains the information about all connected nodes
-
     ' index of node that is selected in Target Selector
     ' -1 if there is not any node selected on Target Selector
     Public SelectedNode As Integer = -1
@@ -216,8 +208,6 @@ Partial Public Class ZB_DEMO1
 
     ' timer to indicate when no messages have been recieved from the radio in a while
     Private XBeeTimer As New System.Threading.Timer(AddressOf Me.XBeeTimeout, "", -1, -1)
-
-    ' periodically sends messages to the target after set time interval
 
     ' periodically sends auto update messages to the target after set time interval
     Private AutoUpdateTimer As New System.Threading.Timer(AddressOf Me.AutoUpdate, "", -1, -1)
