@@ -2,7 +2,7 @@ Imports System.Diagnostics
 Imports System.Text.RegularExpressions
 Imports System.Threading
 
-' The rules, branches and error paths that the jobs rest on.
+' The rules, branches and error paths that the features rest on.
 <Collection("Program")>
 Public Class RuleTests
 

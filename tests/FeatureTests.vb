@@ -1,9 +1,9 @@
 Imports System.Diagnostics
 Imports System.Drawing
 
-' One test a job, driven through the window as a user drives it.
+' One test a feature, driven through the window as a user drives it.
 <Collection("Program")>
-Public Class JobTests
+Public Class FeatureTests
 
     <Fact>
     Public Sub Start_ShowsThreeTabsAndTheStandInPort()
