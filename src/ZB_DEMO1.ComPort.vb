@@ -52,7 +52,10 @@ Partial Public Class ZB_DEMO1
         ResetSelectedNode(False)
         ' A write that blocks longer than 2000 ms throws TimeoutException.
         SelectedSerialPort.WriteTimeout = SERIAL_TIMEOUT
-        ' Started last, after the timers, the pin type table and the write timeout are set up.
+        ' A read that waits longer than 2000 ms throws TimeoutException, so the read thread leaves a
+        ' closed port (Mono does not wake it) before the next port opens.
+        SelectedSerialPort.ReadTimeout = SERIAL_TIMEOUT
+        ' Started last, after the timers, the pin type table and the timeouts are set up.
         ReadThread.Start()
     End Sub
 

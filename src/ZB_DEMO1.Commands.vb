@@ -480,6 +480,8 @@ Partial Public Class ZB_DEMO1
         'Writes message to msg window. Checks to see if a return has been written before checking to see that there is
         'something to write.
         If (EnableMessages.Checked AndAlso (Msg <> "" OrElse MsgWindow.TextLength > 0)) Then
+            ' The colour is set at the end, where the text is appended, wherever the user left the caret.
+            MsgWindow.Select(MsgWindow.TextLength, 0)
             MsgWindow.SelectionColor = TextColor
             MsgWindow.AppendText(Msg & Environment.NewLine)    'Writes a new line in the window
         End If

@@ -1,5 +1,6 @@
 Imports System.Diagnostics
 Imports System.Drawing
+Imports System.Reflection
 
 ' One test a feature, driven through the window as a user drives it.
 <Collection("Program")>
@@ -213,7 +214,15 @@ Public Class FeatureTests
         Assert.Equal("", Messages())
         Discover()
         HideErrors()
+        ' The user pages up in the window (a Page Up key press as the window receives it); later
+        ' messages still append at the end.
+        Run(Sub()
+                F.TabControl1.SelectedTab = F.TabPage3
+                Dim PageUp As Message = Message.Create(F.MsgWindow.Handle, &H100, New IntPtr(Keys.PageUp), IntPtr.Zero)
+                GetType(RichTextBox).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(F.MsgWindow, New Object() {PageUp})
+            End Sub)
         Run(Sub() F.DisplayError("shown in red", True))
+        Assert.EndsWith(">>> shown in red <<<" & Environment.NewLine, Messages())
         Dim ColourOf = Function(Text As String) Read(Function()
                                                          F.MsgWindow.Select(F.MsgWindow.Text.IndexOf(Text), Text.Length)
                                                          Return F.MsgWindow.SelectionColor

@@ -21,7 +21,7 @@ Public Class RuleTests
     End Function
 
     <Fact>
-    Public Sub OpenComPort_WithoutPortOrRadio_ReportsIt()
+    Public Sub OpenComPort_WithoutPortOrRadio_ReportsItThenFindsTheRadio()
         HideErrors()
         Run(Sub()
                 F.TabControl1.SelectedTab = F.TabPage1
@@ -36,7 +36,9 @@ Public Class RuleTests
                 OpenPort(SILENT)
                 Assert.Equal(SILENT, Read(Function() F.debugbox.Text))
                 Assert.True(WaitFor(Function() F.debugbox.Text = SILENT & " - Timeout", 3000))
-                Run(Sub() F.PortCloseButton.PerformClick())
+                ' The read thread leaves the silent port, so the radio's port opened next is found.
+                OpenPort()
+                Assert.True(WaitFor(Function() F.debugbox.Text = PORT & " - Radio Found" AndAlso F.MsgWindow.Text.Contains(NoMoreNodes)), Diag())
             Finally
                 NoRadio.Kill()
                 IO.File.Delete(SILENT)
